@@ -20,7 +20,6 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString), _
          Global.System.Configuration.DefaultSettingValueAttribute("Data Source=localhost,1433;Initial Catalog=seldatec;User ID=seldatec;Password=seldatec")> _
         Public ReadOnly Property DBConnStr() As String
             Get
