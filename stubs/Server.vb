@@ -66,7 +66,7 @@ Module Server
     ''' becomes a quoted one, a one-character class such as [_] in a LIKE pattern matches just that
     ''' character, and an unquoted column alias keeps its case.
     ''' </summary>
-    Function Translate(ByVal sql As String) As String
+    Private Function Translate(ByVal sql As String) As String
         Return tsql.Replace(sql, Function(m)
                                      If m.Groups("like").Success Then Return Regex.Replace(m.Value, "\[(.)\]", Function(c) If("_%\".Contains(c.Groups(1).Value), "\", "") & c.Groups(1).Value)
                                      If m.Groups("id").Success Then Return """" & m.Groups("id").Value.Replace("]]", "]").Replace("""", """""") & """"
