@@ -55,11 +55,11 @@ Public Class Form1
 
         ' The outer join keeps columns that have no MS_Description property, showing a null
         ' description.
-        mySQL = "SELECT 	SCHEMA_NAME(ST.schema_id) AS [Schema Name] " & _
+        mySQL = "SELECT 	SCHEMA_NAME(OBJ.schema_id) AS [Schema Name] " & _
                 "	,Object_name(COL.Object_ID) AS [Table Name] " & _
                 "	,COL.name as [Column Name] " & _
                 "	,ST.name as [Type Name] " & _
-                "	,ST.max_length as [Max Length] " & _
+                "	,COL.max_length as [Max Length] " & _
                 "	,COL.precision as Precision " & _
                 "	,COL.scale as Scale " & _
                 "	,EP.value as [Description] " & _
@@ -75,7 +75,7 @@ Public Class Form1
                 "	OBJ.type_desc = 'USER_TABLE' AND " & _
                 "	(OBJECTPROPERTY(COL.object_id,'IsMsShipped') = 0) " & _
                 "ORDER BY " & _
-                "	SCHEMA_NAME(ST.schema_id) " & _
+                "	SCHEMA_NAME(OBJ.schema_id) " & _
                 "	,OBJECT_NAME(COL.Object_id) " & _
                 "	,COL.name "
 
@@ -148,7 +148,7 @@ Public Class Form1
 
         'http://msdn.microsoft.com/en-us/library/ms184304.aspx
         mySQL = "SELECT " & _
-                "    OBJECT_NAME(schema_id) as [Schema Name], " & _
+                "    SCHEMA_NAME(schema_id) as [Schema Name], " & _
                 "    OBJECT_NAME(parent_object_id) as [Parent Name], * " & _
                 "FROM sys.objects " & _
                 "WHERE ([type] in ('IF', 'TF'))"

@@ -10,6 +10,7 @@ Public Class Form1Tests
     Shared Sub New()
         Using conn As New SqlConnection(ConnStr), cmd As New SqlCommand(
             "DROP SCHEMA IF EXISTS dbo CASCADE; CREATE SCHEMA dbo; " &
+            "DROP SCHEMA IF EXISTS app CASCADE; CREATE SCHEMA app; CREATE TABLE app.z (code varchar(20)); " &
             "CREATE TABLE dbo.t1 (id int, note text); COMMENT ON COLUMN dbo.t1.note IS 'Free text'; " &
             "INSERT INTO dbo.t1 VALUES (1, 'a'), (2, 'b'), (3, 'c'); " &
             "CREATE TABLE dbo.[odd]]name] (id int); INSERT INTO dbo.[odd]]name] VALUES (7); " &
@@ -24,7 +25,7 @@ Public Class Form1Tests
     End Sub
 
     ' Shows Form1, opens the tab of the named Display button, clicks it and returns the rows bound
-    ' to that tab's grid, each as the given columns joined by ":", in order.
+    ' to that tab's grid in their order, each as the given columns joined by ":".
     Private Shared Function Display(ByVal button As String, ByVal ParamArray columns As String()) As String()
         Using form As New SeldaTec.Form1
             form.Show()
@@ -32,19 +33,19 @@ Public Class Form1Tests
             CType(btn.Parent.Parent, TabControl).SelectedTab = CType(btn.Parent, TabPage)
             btn.PerformClick()
             Dim table As DataTable = btn.Parent.Controls.OfType(Of DataGridView)().Single().DataSource
-            Return table.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(":", columns.Select(Function(c) r(c)))) _
-                .OrderBy(Function(s) s, StringComparer.Ordinal).ToArray()
+            Return table.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(":", columns.Select(Function(c) r(c)))).ToArray()
         End Using
     End Function
 
     <Fact>
     Public Sub Tables_ListsEachTableWithItsRowAndColumnCounts()
-        Assert.Equal({"odd]name:1:1", "t1:3:2"}, Display("btnTablesDisplay", "object_name", "RowsCount", "ColumnCount"))
+        Assert.Equal({"odd]name:1:1", "t1:3:2", "z:0:1"}, Display("btnTablesDisplay", "object_name", "RowsCount", "ColumnCount"))
     End Sub
 
     <Fact>
-    Public Sub Columns_ListsEachColumnWithItsComment()
-        Assert.Equal({"odd]name:id:", "t1:id:", "t1:note:Free text"}, Display("btnColumnsDisplay", "Table Name", "Column Name", "Description"))
+    Public Sub Columns_ListsEachColumnWithItsTablesSchemaItsLengthAndComment()
+        Assert.Equal({"app:z:code:20:", "dbo:odd]name:id:4:", "dbo:t1:id:4:", "dbo:t1:note:-1:Free text"},
+                     Display("btnColumnsDisplay", "Schema Name", "Table Name", "Column Name", "Max Length", "Description"))
     End Sub
 
     <Fact>
@@ -55,12 +56,12 @@ Public Class Form1Tests
     ' sp_helpdiagrams stands for the diagram support procedures that the tab leaves out.
     <Fact>
     Public Sub StoredProcedures_ListsEachProcedureButDiagramSupport()
-        Assert.Equal({"p1:P", "p2:P"}, Display("btnSProc", "name", "type"))
+        Assert.Equal({"p1:P", "p2:P"}, Display("btnSProc", "name", "type").OrderBy(Function(s) s, StringComparer.Ordinal))
     End Sub
 
     <Fact>
-    Public Sub TableValuedFunctions_ListsEachFunctionWithItsType()
-        Assert.Equal({"f_pl:TF", "f_sql:IF"}, Display("btnTVF", "name", "type"))
+    Public Sub TableValuedFunctions_ListsEachFunctionWithItsSchemaAndType()
+        Assert.Equal({"dbo:f_pl:TF", "dbo:f_sql:IF"}, Display("btnTVF", "Schema Name", "name", "type").OrderBy(Function(s) s, StringComparer.Ordinal))
     End Sub
 
     <Fact>
