@@ -39,7 +39,7 @@ CREATE OR REPLACE VIEW sys.procedures AS SELECT * FROM sys.objects WHERE type = 
 
 CREATE OR REPLACE VIEW sys.columns AS
 SELECT attrelid::int AS object_id, attnum::int AS column_id, attname::text AS name, atttypid::int AS user_type_id,
-       CASE WHEN attlen > 0 THEN attlen WHEN atttypmod > 4 THEN atttypmod - 4 ELSE -1 END AS max_length,
+       CASE WHEN attlen > 0 THEN attlen WHEN atttypid IN ('varchar'::regtype, 'bpchar'::regtype) AND atttypmod > 4 THEN atttypmod - 4 ELSE -1 END AS max_length,
        CASE WHEN atttypid = 'numeric'::regtype AND atttypmod > 4 THEN (atttypmod - 4) >> 16 ELSE 0 END AS precision,
        CASE WHEN atttypid = 'numeric'::regtype AND atttypmod > 4 THEN (atttypmod - 4) & 65535 ELSE 0 END AS scale
 FROM pg_attribute WHERE attnum > 0 AND NOT attisdropped;
