@@ -16,6 +16,10 @@ BEGIN
     ON CONFLICT (object_id) DO UPDATE SET modify_date = localtimestamp;
 END $$;
 
+-- Whether a schema is PostgreSQL's own or the stand-in's, where SQL Server's shipped objects live.
+CREATE OR REPLACE FUNCTION sys.is_shipped_schema(schema name) RETURNS boolean LANGUAGE sql IMMUTABLE
+    AS $$ SELECT $1 LIKE 'pg\_%' OR $1 IN ('information_schema', 'sys') $$;
+
 CREATE OR REPLACE VIEW sys.objects AS
 SELECT o.name::text AS name, o.oid::int AS object_id, o.ns::int AS schema_id, 0 AS parent_object_id,
        o.type, o.type_desc, d.create_date, d.modify_date, 0 AS is_ms_shipped
@@ -33,7 +37,7 @@ FROM (SELECT relname, oid, relnamespace,
        WHERE p.prokind = 'p' OR p.proretset) AS o (name, oid, ns, type, type_desc)
 JOIN pg_namespace n ON n.oid = o.ns
 LEFT JOIN sys.object_dates d ON d.object_id = o.oid
-WHERE n.nspname NOT LIKE 'pg\_%' AND n.nspname NOT IN ('information_schema', 'sys');
+WHERE NOT sys.is_shipped_schema(n.nspname);
 
 CREATE OR REPLACE VIEW sys.procedures AS SELECT * FROM sys.objects WHERE type = 'P';
 
@@ -62,7 +66,7 @@ CREATE OR REPLACE FUNCTION sys.object_name(id int) RETURNS text LANGUAGE sql STA
     AS 'SELECT name FROM sys.objects WHERE object_id = id';
 -- Looks the id up by index: sys.objects can't, and the Columns tab calls this for every column.
 CREATE OR REPLACE FUNCTION sys.objectproperty(id int, property text) RETURNS int LANGUAGE sql STABLE AS $$
-    SELECT (n.nspname LIKE 'pg\_%' OR n.nspname IN ('information_schema', 'sys'))::int
+    SELECT sys.is_shipped_schema(n.nspname)::int
     FROM (SELECT relnamespace FROM pg_class WHERE oid = id UNION ALL SELECT pronamespace FROM pg_proc WHERE oid = id) AS o (ns)
     JOIN pg_namespace n ON n.oid = o.ns WHERE property = 'IsMsShipped' $$;
 
